@@ -59,16 +59,19 @@ Friend Module Store
         Return ds
     End Function
 
+    ''' <summary>The out-parameters of a method that answers returnValue.</summary>
+    Function Answer(ByVal returnValue As Integer) As ManagementBaseObject
+        Dim result As New ManagementBaseObject
+        result("ReturnValue") = returnValue
+        Return result
+    End Function
+
     ''' <summary>Writes a namespace back and gives the ReturnValue: 0, or 2 (access denied).</summary>
     Function Save(ByVal ds As DataSet, ByVal file As String) As ManagementBaseObject
-        Dim result As New ManagementBaseObject
-        result("ReturnValue") = 2
-        If Not (IO.File.Exists(file) AndAlso New IO.FileInfo(file).IsReadOnly) Then
-            IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(file))
-            ds.WriteXml(file, XmlWriteMode.WriteSchema)
-            result("ReturnValue") = 0
-        End If
-        Return result
+        If IO.File.Exists(file) AndAlso New IO.FileInfo(file).IsReadOnly Then Return Answer(2)
+        IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(file))
+        ds.WriteXml(file, XmlWriteMode.WriteSchema)
+        Return Answer(0)
     End Function
 End Module
 
@@ -148,11 +151,7 @@ Public Class ManagementClass
             Next
         End If
         For Each row As DataRow In table.Select()
-            If LCase(row("Name")) = LCase(inParameters("Name")) Then
-                Dim duplicate As New ManagementBaseObject
-                duplicate("ReturnValue") = 22
-                Return duplicate
-            End If
+            If LCase(row("Name")) = LCase(inParameters("Name")) Then Return Answer(22)
         Next
         Dim share As DataRow = table.NewRow()
         For Each name As String In shareColumns
