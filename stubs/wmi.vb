@@ -66,11 +66,15 @@ Friend Module Store
         Return result
     End Function
 
-    ''' <summary>Writes a namespace back and gives the ReturnValue: 0, or 2 (access denied).</summary>
+    ''' <summary>
+    ''' Writes a namespace back, through a file of its own that then takes the store file's place so
+    ''' that no reader sees it half written, and gives the ReturnValue: 0, or 2 (access denied).
+    ''' </summary>
     Function Save(ByVal ds As DataSet, ByVal file As String) As ManagementBaseObject
         If IO.File.Exists(file) AndAlso New IO.FileInfo(file).IsReadOnly Then Return Answer(2)
         IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(file))
-        ds.WriteXml(file, XmlWriteMode.WriteSchema)
+        ds.WriteXml(file & ".new", XmlWriteMode.WriteSchema)
+        If IO.File.Exists(file) Then IO.File.Replace(file & ".new", file, Nothing) Else IO.File.Move(file & ".new", file)
         Return Answer(0)
     End Function
 End Module
