@@ -14,7 +14,7 @@ Public Class shares
         Dim opt As New System.Management.ConnectionOptions
         opt.Username = user
         opt.Password = pass
-        opt.Authority = "NTLMDOMAIN:domainName"
+        opt.Authority = Nothing ' NTLM, in the domain that user names (DOMAIN\name)
         Dim scope As New System.Management.ManagementScope(sPath, opt)
 
         Dim classInstance As New System.Management.ManagementClass(scope, sPath, Nothing)
@@ -118,8 +118,8 @@ Public Class shares
     End Function
 
     ''' <summary>
-    ''' Process.Start does not wait, so neither net.exe call is awaited and neither result is
-    ''' checked here.
+    ''' The existing share of the folder is removed before it is shared again. The net.exe call that
+    ''' shares it is not awaited, and neither result is checked here.
     ''' </summary>
     Shared Sub CreateAndShareDirectory(ByVal directory As String, ByVal sharename As String, ByVal description As String)
         Dim directorycopy As String = directory
@@ -135,17 +135,19 @@ Public Class shares
             Dim deleteinfo As New ProcessStartInfo("net.exe")
             deleteinfo.Arguments = "share """ & directorycopy & """ /delete"
             deleteinfo.WindowStyle = ProcessWindowStyle.Hidden
-            Process.Start(deleteinfo)
+            Using deleteProcess As Process = Process.Start(deleteinfo)
+                deleteProcess.WaitForExit()
+            End Using
         End If
 
         'share directory
         Dim shareinfo As New ProcessStartInfo("net.exe")
         ' Quotes are stripped from the name and remark so they cannot end the quoted arguments
         ' early. For example, name Stock, folder C:\data and remark My files give: share
-        ' Stock="C:\data" /remark:"My files"
-        shareinfo.Arguments = "share " & Replace(sharename, """", "") & "=""" & directorycopy & """ /remark:""" & Replace(description, """", "") & """"
+        ' "Stock"="C:\data" /remark:"My files"
+        shareinfo.Arguments = "share """ & Replace(sharename, """", "") & """=""" & directorycopy & """ /remark:""" & Replace(description, """", "") & """"
         shareinfo.WindowStyle = ProcessWindowStyle.Hidden
-        Process.Start(shareinfo)
+        Process.Start(shareinfo).Dispose() ' releases the handle only: net.exe goes on
 
     End Sub
 

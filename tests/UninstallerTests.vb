@@ -128,11 +128,20 @@ Public Class UninstallerTests
         Dim newFolder As String = Path.Combine(store, "shared")
         shares.CreateAndShareDirectory(newFolder & "\", "shared", "new ""folder""")
         Assert.True(Directory.Exists(newFolder))
+        waitForShare("shared")
+        Assert.Equal(New Object() {newFolder}, shares.GetSharedFolders())
+        shares.CreateAndShareDirectory(newFolder, "again", "the same folder")
+        Assert.Empty(shares.GetSharedFolders())
+        waitForShare("again")
+        Assert.Equal(New Object() {newFolder}, shares.GetSharedFolders())
+    End Sub
+
+    ''' <summary>Waits up to 20 s for net.exe, which CreateAndShareDirectory leaves running, to make the share.</summary>
+    Private Sub waitForShare(ByVal name As String)
         Dim waited As Integer = 0
-        While shares.GetSharedFolders().Count = 0 AndAlso waited < 20000
+        While Not New System.Management.ManagementObjectSearcher("select * from Win32_Share").Get().Cast(Of Object)().Any(Function(share) share("Name") = name) AndAlso waited < 20000
             Threading.Thread.Sleep(200)
             waited += 200
         End While
-        Assert.Equal(New Object() {newFolder}, shares.GetSharedFolders())
     End Sub
 End Class
