@@ -52,8 +52,6 @@ Public Class shares
         Dim searcher As New System.Management.ManagementObjectSearcher( _
             "select * from win32_share")
 
-        Dim sharetClass As New System.Management.ManagementClass("Win32_Share")
-
         For Each share As System.Management.ManagementObject In searcher.Get
             Dim drType As String = share("Type").ToString
             If drType = "0" Then 'Type 0 = Disk Drive
@@ -80,13 +78,9 @@ Public Class shares
         ' Resolving to the full path lets a relative argument match the absolute Path that WMI
         ' reports.
         dirToUnshare = My.Computer.FileSystem.GetDirectoryInfo(pRelativePath).FullName
-        Dim dir As New System.IO.DirectoryInfo(pRelativePath)
 
         Dim searcher As New System.Management.ManagementObjectSearcher( _
             "select * from win32_share")
-
-        Dim sharetClass As New System.Management.ManagementClass("Win32_Share")
-
 
         For Each share As System.Management.ManagementObject In searcher.Get
             Dim drType As String = share("Type").ToString
