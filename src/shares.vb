@@ -88,14 +88,14 @@ Public Class shares
                 Dim path As String = share("Path").ToString
                 ' Both sides are lowercased because Windows paths ignore case.
                 If LCase(path) = LCase(dirToUnshare) Then
-                    Dim methods As System.Management.ManagementBaseObject
-                    methods = share.InvokeMethod("delete", Nothing, Nothing)
+                    Dim outParams As System.Management.ManagementBaseObject
+                    outParams = share.InvokeMethod("delete", Nothing, Nothing)
 
-                    Dim result As Integer = methods.Properties("ReturnValue").Value
+                    Dim result As Integer = outParams.Properties("ReturnValue").Value
                     If result <> 0 Then
                         Dim errMessage As String = "Unable to unshare directory. "
                         ' Any code other than 2 or 22 keeps only the generic message.
-                        Select Case CInt(methods.Properties("ReturnValue").Value)
+                        Select Case result
                             Case 2
                                 errMessage &= "Access denied"
                             Case 22 '21 it is written on msdn.microsoft.com
